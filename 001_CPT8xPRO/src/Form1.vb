@@ -36,11 +36,13 @@ Public Class Form1
         Catch ex As Exception
             MessageBox.Show("Wystąpił błąd podczas odczytu konfiguracji" & vbCrLf & "(" & ex.Message & ")", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Pozamykaj()
+            Exit Sub
         End Try
 
         If Not System.IO.Directory.Exists(Katalog) Then
             MessageBox.Show("Katalog dla plików z inwentaryzatora nie istnieje:" & vbCrLf & Katalog, "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             Pozamykaj()
+            Exit Sub
         End If
         If Not System.IO.Directory.Exists(Katalog & "nowe") Then
             Try
@@ -48,6 +50,7 @@ Public Class Form1
             Catch ex As Exception
                 MessageBox.Show("Błąd przy tworzeniu katalogu " & Katalog & "nowe", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Pozamykaj()
+                Exit Sub
             End Try
         End If
         If Not System.IO.Directory.Exists(Katalog & "stare") Then
@@ -56,6 +59,7 @@ Public Class Form1
             Catch ex As Exception
                 MessageBox.Show("Błąd przy tworzeniu katalogu " & Katalog & "stare", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Pozamykaj()
+                Exit Sub
             End Try
         End If
 
@@ -95,6 +99,7 @@ Public Class Form1
         Catch ex As Exception
             MessageBox.Show("Błąd podczas otwarcia pliku " & NazwaPlikowejImportPZ & vbCrLf & "(" & ex.Message & ")", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Stop)
             Pozamykaj()
+            Exit Sub
         End Try
 
         OpenFileDialogPlikImportPZ = New OpenFileDialog

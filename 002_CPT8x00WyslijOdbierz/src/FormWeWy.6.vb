@@ -353,7 +353,7 @@ Partial Public Class FormWeWy
         End If
     End Sub
 
-    Private Sub DataGridViewPromocje_CellEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles DataGridViewPromocje.CellEnter
+    Private Sub DataGridViewPromocje_CellEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridViewPromocje.CellEnter, DataGridViewPromocje.SelectionChanged
         ListaTowarowPromocyjnych()
     End Sub '
 

@@ -421,33 +421,29 @@ Public Class FormKonfig
                                            MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes Then
                                             MessageBox.Show("Dopóki nowy kolektor i program EtDruk nie pojawi się na liście w programie KC-Firma, trzeba zadecydować który z poniższych będzie symulować:" & vbNewLine & " - CipherLab 8000/8300 (TORELL)" & vbNewLine & " - CipherLab 711/720 (TORELL)", "Informacja", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                         Else
-                                            With File
-                                                If .Exists(Application.StartupPath & "\CPT8xPRO.exe") Then
+                                                If File.Exists(Application.StartupPath & "\CPT8xPRO.exe") Then
                                                     ' Move runs first so the previous program survives
                                                     ' under the "(poprzedni)" name. File.Move throws if
                                                     ' that name already exists; the enclosing catch then
                                                     ' reports it and nothing is replaced.
-                                                    .Move(TextKatalogTransmisjiZKolektorem.Text & "\232_read.exe", TextKatalogTransmisjiZKolektorem.Text & "\232_read (poprzedni).exe")
-                                                    .Copy(Application.StartupPath & "\CPT8xPRO.exe", TextKatalogTransmisjiZKolektorem.Text & "\232_read.exe")
+                                                    File.Move(TextKatalogTransmisjiZKolektorem.Text & "\232_read.exe", TextKatalogTransmisjiZKolektorem.Text & "\232_read (poprzedni).exe")
+                                                    File.Copy(Application.StartupPath & "\CPT8xPRO.exe", TextKatalogTransmisjiZKolektorem.Text & "\232_read.exe")
                                                     MessageBox.Show("Program komunikacyjny został skopiowany do wskazanego folderu." & vbNewLine & "W programie KC-Firma używaj kolektora danych" & vbNewLine & """CipherLab 711/720 (TORELL)""." _
                                                                     & vbNewLine & "Stary sterownik pozostał pod nazwą ""232_read (poprzedni).exe"".", "Informacja", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                                 End If
-                                            End With
                                         End If
                                     End If
                                 Else
-                                    With File
-                                        If .Exists(Application.StartupPath & "\CPT8xPRO.exe") Then
+                                        If File.Exists(Application.StartupPath & "\CPT8xPRO.exe") Then
                                             ' Same order as for 232_read.exe: the old file is
                                             ' renamed first, and the rename throws if "ir_read
                                             ' (poprzedni).exe" already exists.
-                                            .Move(TextKatalogTransmisjiZKolektorem.Text & "\ir_read.exe", TextKatalogTransmisjiZKolektorem.Text & "\ir_read (poprzedni).exe")
-                                            .Copy(Application.StartupPath & "\CPT8xPRO.exe", TextKatalogTransmisjiZKolektorem.Text & "\ir_read.exe")
+                                            File.Move(TextKatalogTransmisjiZKolektorem.Text & "\ir_read.exe", TextKatalogTransmisjiZKolektorem.Text & "\ir_read (poprzedni).exe")
+                                            File.Copy(Application.StartupPath & "\CPT8xPRO.exe", TextKatalogTransmisjiZKolektorem.Text & "\ir_read.exe")
                                             MessageBox.Show("Program komunikacyjny został skopiowany do wskazanego folderu." & vbNewLine & "W programie KC-Firma wybierz kolektor danych" & vbNewLine & """CipherLab 8000/8300 (TORELL)""." _
                                                             & vbNewLine & "Możeż także ustawić go jako domyślny" _
                                                             & vbNewLine & "Stary sterownik pozostał pod nazwą ""ir_read (poprzedni).exe"".", "Informacja", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                         End If
-                                    End With
                                 End If
                             Else
                                 ' jest ok
