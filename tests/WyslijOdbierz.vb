@@ -236,12 +236,12 @@ Public Class WyslijOdbierz_Testy
                  Directory.CreateDirectory(Path.Combine(Katalog, "nowe"))
                  Assert.False(Okno.PrzetworzOdczyt("1:DOK|PZ|A|1" & vbCr & "3:POZ|5901234567890|1" & vbCr & "OK-SEND-TRA" & vbCr))
                  Assert.Empty(Directory.GetFiles(Path.Combine(Katalog, "nowe")))
-                 For i As Integer = 1 To 2
+                 For i As Integer = 1 To 3
                      Assert.True(Okno.PrzetworzOdczyt("1:DOK|PZ| A/B:C |1*2" & vbCr & "2:POZ|5901234567890|" & i & vbCr & "3:DOK|Nieznany|X|1" & vbCr & "4:POZ|5907777777777|9" & vbCr & "OK-SEND-TRA" & vbCr))
                  Next
              End Sub)
-        Assert.Equal({"PZ A-B;C 1#2 - kopia 1.txt", "PZ A-B;C 1#2.txt"}, Directory.GetFiles(Path.Combine(Katalog, "nowe")).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n))
-        Assert.Equal("5901234567890,2" & vbCrLf, File.ReadAllText(Path.Combine(Katalog, "nowe", "PZ A-B;C 1#2 - kopia 1.txt")))
+        Assert.Equal({"PZ A-B;C 1#2 - kopia 1.txt", "PZ A-B;C 1#2 - kopia 2.txt", "PZ A-B;C 1#2.txt"}, Directory.GetFiles(Path.Combine(Katalog, "nowe")).Select(Function(p) Path.GetFileName(p)).OrderBy(Function(n) n))
+        Assert.Equal("5901234567890,3" & vbCrLf, File.ReadAllText(Path.Combine(Katalog, "nowe", "PZ A-B;C 1#2 - kopia 2.txt")))
     End Sub
 
     <Fact>
