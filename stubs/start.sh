@@ -11,7 +11,7 @@ set -e
 stubs=$(cd "$(dirname "$0")" && pwd)
 root=$(dirname "$stubs")
 bin=$root/bin
-mkdir -p "$bin"
+mkdir -p "$bin/Inwent"
 [ -f "$bin/ioctl_pty.so" ] || gcc -shared -fPIC -o "$bin/ioctl_pty.so" "$stubs/ioctl_pty.c" -ldl
 export MONO_IOMAP=all LD_PRELOAD=$bin/ioctl_pty.so
 if [ "$1" = test ]; then

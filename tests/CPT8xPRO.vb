@@ -10,7 +10,7 @@ Public Class CPT8xPRO_Testy
     <Fact>
     Public Sub P1_OdczytDokumentowPrzyStarcie()
         Kolektor("DOK|PZ|AP-M8N|130", "POZ|5901234567890|12", "DOK|Inwentaryzacja|TT|12", "POZ|5907777777777|3",
-                 "DOK|Wlasny|A/B|7", "POZ|123|1", "DOK|PZ|AP-M8N|130", "POZ|5901234567890|5")
+                 "DOK|Własny dok.|A/B|7", "POZ|123|1", "DOK|PZ|AP-M8N|130", "POZ|5901234567890|5")
         Dim Teksty As List(Of String) = Okna(Sub() Call New Form1().Show())
         Assert.Equal({"[Plik]"}, Teksty)
         Assert.Equal("5901234567890,12" & vbCrLf, Nowe("PZ AP-M8N 130.txt"))

@@ -79,9 +79,10 @@ Public Class WyslijOdbierz_Testy
 
     <Fact>
     Public Sub W3_OdbiorDokumentow()
-        Kolektor("DOK|PZ|AP-M8N|130", "POZ|5901234567890|12", "POZ|5907777777777|1")
+        Kolektor("DOK|PZ|AP-M8N|130", "POZ|5901234567890|12", "POZ|5907777777777|1", "DOK|Własny dok.|TT|127", "POZ|123|4")
         WeWy(Sub(Okno) Okno.ButOdbierz.PerformClick())
         Assert.Equal({"Odczyt zakończony powodzeniem"}, Teksty)
+        Assert.Equal("123,4" & vbCrLf, File.ReadAllText(Path.Combine(Katalog, "nowe", "TT 127.txt")))
         Assert.Equal("5901234567890,12" & vbCrLf & "5907777777777,1" & vbCrLf, File.ReadAllText(Path.Combine(Katalog, "nowe", "PZ AP-M8N 130.txt")))
         Assert.Contains("Transactions:0", Zapytaj("STATUS"))
     End Sub
@@ -105,6 +106,19 @@ Public Class WyslijOdbierz_Testy
         Dim Kopia As String() = File.ReadAllLines(KopiaBazy)
         Assert.Contains("Date DB:" & Kopia(0), Zapytaj("STATUS"))
         Assert.Equal(Zapisane, Kopia.Skip(1).OrderBy(Function(r) r, StringComparer.Ordinal))
+    End Sub
+
+    <Fact>
+    Public Sub W4_BladWysylaniaOdblokowujeOkno()
+        Ustaw("Tow z wybranych grup", "Tak")
+        UstawW("Grupy", "Napoje", "False")
+        Kolektor()
+        WeWy(Sub(Okno)
+                 Okno.ButWyslijWszystko.PerformClick()
+                 Assert.True(Okno.PanelGora.Enabled And Okno.ButDrukuj.Enabled)
+                 Assert.Equal("", Okno.LblRodzajTransm.Text)
+             End Sub)
+        Assert.StartsWith("Wystąpił błąd podczas wysyłania danych z bazy do kolektora", Teksty.Single())
     End Sub
 
     <Fact>
@@ -177,6 +191,8 @@ Public Class WyslijOdbierz_Testy
                  Okno.CheckTylkoAktywneProm.Checked = True
                  Assert.Equal({"PROM/1"}, Kolumna(Okno.DataGridViewPromocje, 1))
                  Assert.Equal({"Sok jabłkowy", "Czekolada"}, Kolumna(Okno.DataGridViewTowary, 2))
+                 Okno.CheckTylkoAktywneProm.Checked = False
+                 Assert.Equal({"Sok jabłkowy", "Czekolada"}, Kolumna(Okno.DataGridViewTowary, 2))
                  Okno.CheckOdznacz.Checked = False
                  Assert.Equal({"False", "False"}, Kolumna(Okno.DataGridViewTowary, 1))
                  Assert.Equal("Zaznacz wszystkie", Okno.CheckOdznacz.Text)
@@ -200,6 +216,18 @@ Public Class WyslijOdbierz_Testy
         Assert.StartsWith("5901234567890Sok jabłkowy ", Etykieta(0))
         Assert.EndsWith("2.99    0.00    0.000     23% szt       S1      1.000   " & Space(20) & "Tymbark".PadRight(25), Etykieta(0))
         Assert.StartsWith("5907777777777Czekolada ", Etykieta(1))
+    End Sub
+
+    <Fact>
+    Public Sub W10_AnulowaniePotwierdzeniaOdblokowujeOkno()
+        Kolektor()
+        WeWy(Sub(Okno)
+                 Okno.CheckPotwierdzKazdaEtyk.Checked = True
+                 Okno.ButDrukuj.PerformClick()
+                 Assert.True(Okno.PanelGora.Enabled And Okno.ButDrukuj.Enabled)
+                 Assert.False(Okno.SerialPortCom.IsOpen)
+             End Sub, Function(t) DialogResult.Cancel)
+        Assert.Single(File.ReadAllLines(Etykiety))
     End Sub
 
     <Fact>

@@ -270,6 +270,7 @@ Public Class Form1
     End Sub
 
     Private Sub UstawComa()
+        SerialPortCom.Encoding = System.Text.Encoding.Default
         If OdczytParam("Konfiguracja", "Domyślne urządzenie/port") = "8300 RS-232" Then
             SerialPortCom.PortName = "COM" & OdczytParam("Konfiguracja", "Numer portu Com dla 8300 RS-232", "1")
             ' The registry string is converted implicitly; a non-numeric value throws, and each

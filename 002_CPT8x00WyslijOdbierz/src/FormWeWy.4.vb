@@ -518,7 +518,6 @@ Dalej:
             End Try
         Catch ex As Exception
             MessageBox.Show("Wystąpił błąd podczas wysyłania danych z bazy do kolektora" & vbCrLf & "(" & ex.Message & ")", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
-            Exit Sub
         End Try
 
 Koniec:

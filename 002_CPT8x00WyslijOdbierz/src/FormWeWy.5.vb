@@ -358,6 +358,7 @@ Partial Public Class FormWeWy
 
     'Procedura ustawiajaca numer portu komunikacyjnego
     Private Sub UstawComa()
+        SerialPortCom.Encoding = System.Text.Encoding.Default
         If RadioCom8300RS.Checked Then
             SerialPortCom.PortName = "COM" & OdczytParam("Konfiguracja", "Numer portu Com dla 8300 RS-232", "1")
             ' The configured speed is converted from a string. A non-numeric value throws, and the

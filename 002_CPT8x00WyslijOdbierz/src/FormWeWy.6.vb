@@ -279,6 +279,7 @@ Partial Public Class FormWeWy
         ' Value-change events fire while the form is being set up, and this guard keeps them from
         ' reaching the database too early.
         If Not Zaladowane Then Exit Sub
+        IdOstatniejPromocji = 0
         DataGridViewPromocje.Rows.Clear()
         Try
             Dim Polaczenie As New ADODB.Connection

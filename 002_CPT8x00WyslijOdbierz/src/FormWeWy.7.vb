@@ -118,7 +118,7 @@ Partial Public Class FormWeWy
                     If CheckPotwierdzKazdaEtyk.Checked = True Then
                         Dim d As DialogResult = MessageBox.Show("Oderwij wydrukowaną etykietę" & vbCrLf & "Czy pytać przy kolejnym wydruku?", "Wydruk", MessageBoxButtons.YesNoCancel, MessageBoxIcon.Information, MessageBoxDefaultButton.Button1)
                         If d = Windows.Forms.DialogResult.No Then CheckPotwierdzKazdaEtyk.Checked = False
-                        If d = Windows.Forms.DialogResult.Cancel Then Exit Sub
+                        If d = Windows.Forms.DialogResult.Cancel Then Exit Try
                     End If
 
                 End If
