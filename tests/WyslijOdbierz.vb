@@ -85,6 +85,12 @@ Public Class WyslijOdbierz_Testy
         Assert.Equal("123,4" & vbCrLf, File.ReadAllText(Path.Combine(Katalog, "nowe", "TT 127.txt")))
         Assert.Equal("5901234567890,12" & vbCrLf & "5907777777777,1" & vbCrLf, File.ReadAllText(Path.Combine(Katalog, "nowe", "PZ AP-M8N 130.txt")))
         Assert.Contains("Transactions:0", Zapytaj("STATUS"))
+        ' No collector: the buttons are enabled again.
+        Zatrzymaj()
+        WeWy(Sub(Okno)
+                 Okno.ButOdbierz.PerformClick()
+                 Assert.True(Okno.PanelGora.Enabled And Okno.ButDrukuj.Enabled)
+             End Sub)
     End Sub
 
     <Fact>
@@ -113,6 +119,10 @@ Public Class WyslijOdbierz_Testy
         Ustaw("Tow z wybranych grup", "Tak")
         UstawW("Grupy", "Napoje", "False")
         Kolektor()
+        WeWy(Sub(Okno) Okno.ButWyslijWszystko.PerformClick())
+        Assert.Equal({"Brak danych do wysłania"}, Teksty)
+        Ustaw("Tow z wybranych grup", "Nie")
+        SQL("UPDATE Towary SET ce_sb = NULL WHERE Id = 1;")
         WeWy(Sub(Okno)
                  Okno.ButWyslijWszystko.PerformClick()
                  Assert.True(Okno.PanelGora.Enabled And Okno.ButDrukuj.Enabled)

@@ -136,7 +136,8 @@ Public Class FormListaInw
                                     Kom3 = False
                                 Case System.Windows.Forms.DialogResult.Cancel
                                     ' Rows handled before this prompt have already had their
-                                    ' settings removed, and the grid is not refilled.
+                                    ' settings removed, so the grid is refilled.
+                                    Wypelnij()
                                     Exit Sub
                             End Select
                         End If
@@ -177,7 +178,7 @@ Public Class FormListaInw
         PrintDocument1 = New Drawing.Printing.PrintDocument()
         PrintDocument1.DocumentName = Application.ProductName
         Dim prtdialog As New PrintDialog()
-        prtdialog.ShowDialog()
+        If prtdialog.ShowDialog() <> DialogResult.OK Then Exit Sub
         PrintDocument1.PrinterSettings = prtdialog.PrinterSettings
         PrintPreviewDialog1 = New System.Windows.Forms.PrintPreviewDialog
         PrintPreviewDialog1.AutoScrollMargin = New System.Drawing.Size(0, 0)

@@ -16,7 +16,7 @@ Partial Public Class FormWeWy
             KatalogPlikow = Trim(OdczytParam("Konfiguracja", "Katalog Plików", "") & " ") + "\"  ' Katalog, w którym powstają pliki m8300 lub m8400 bądź do którego one się przesyła
             BazaDanych = OdczytParam("Konfiguracja", "Baza danych", "")     ' Ścieżka do pliku bazy danych
             Uzytkow = OdczytParam("Konfiguracja", "User", "Admin")
-            If KatalogPlikow = "" Or BazaDanych = "" Then
+            If KatalogPlikow = "\" Or BazaDanych = "" Then
                 MessageBox.Show("Program do ubsługi kolektora danych CPT-8x00 nie jest skonfigurowany" & vbNewLine & _
                                 "Uruchom program ""Konfiguracja kolektora CipherLab CPT do współpracy z KC-Firma"" z Menu Start", _
                                 "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
@@ -24,8 +24,9 @@ Partial Public Class FormWeWy
                 Exit Sub
             End If
             ' Collapses the doubled separator when the configured folder already ended in a
-            ' backslash: "C:\Dane\" became "C:\Dane\\" and is reduced back to "C:\Dane\".
-            KatalogPlikow = KatalogPlikow.Replace("\\", "\")
+            ' backslash: "C:\Dane\" became "C:\Dane\\" and is reduced back to "C:\Dane\". The first
+            ' character is kept, so a network path "\\serwer\Dane" keeps its leading "\\".
+            KatalogPlikow = Mid(KatalogPlikow, 1, 1) & Mid(KatalogPlikow, 2).Replace("\\", "\")
             If OdczytParam("Konfiguracja", "Transmisyjny", "") <> "Tak" Then
                 MessageBox.Show("Ten komputer nie jest skonfigurowany jako transmisyjny do kolektora.", _
                                 "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -333,7 +334,7 @@ Partial Public Class FormWeWy
 
     ''' <summary>
     ''' Returns text that starts with AND, so it must follow a WHERE clause. Groups are matched by
-    ''' name, with single quotes doubled for SQL.
+    ''' name, with single quotes doubled for SQL. With no group ticked, no product passes.
     ''' </summary>
     Private Function DajGrupy() As String
         Dim GrupyWarunki As String = ""
@@ -345,6 +346,7 @@ Partial Public Class FormWeWy
                 GrupyWarunki &= Nazwa & "'" & Zapodajnik.ToString.Replace("'", "''") & "'"
                 Nazwa = " OR Nazwa = "
             Next
+            If CheckedListaGrup.CheckedItems.Count = 0 Then GrupyWarunki &= "1 = 0"
             GrupyWarunki &= " ) "
         End If
         Return GrupyWarunki

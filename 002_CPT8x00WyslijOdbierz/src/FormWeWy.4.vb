@@ -88,7 +88,7 @@ Partial Public Class FormWeWy
             Application.DoEvents()
             BaDa.ConnectionTimeout = 3
             BaDa.CommandTimeout = 20
-            BaDa.Open("Driver={Microsoft Access Driver (*.mdb)};Dbq=" & BazaDanych & ";Uid=" & Uzytkow & "Pwd=;" & Haslo & ";")
+            BaDa.Open("Driver={Microsoft Access Driver (*.mdb)};Dbq=" & BazaDanych & ";Uid=" & Uzytkow & ";Pwd=" & Haslo & ";")
             If BaDa Is Nothing Then
                 OdBlokujBut()
                 LblRodzajTransm.Text = ""
@@ -99,7 +99,10 @@ Partial Public Class FormWeWy
                 ProgressBar1.Style = ProgressBarStyle.Blocks
             End If
         Catch ex As Exception
+            MessageBox.Show("Wystąpił błąd podczas wysyłania danych z bazy do kolektora" & vbCrLf & "(" & ex.Message & ")", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
             OdBlokujBut()
+            LblRodzajTransm.Text = ""
+            ProgressBar1.Style = ProgressBarStyle.Blocks
             Exit Sub
         End Try
 
@@ -217,7 +220,8 @@ Partial Public Class FormWeWy
             Dim Aktualizacja As Boolean = True
             Dim PierwsWyslany As Boolean = False
 
-            ' Przerwij is set by a device error reply and ends the loop after the current row.
+            ' Przerwij is set by a device error reply and ends the loop after the current row (or
+            ' by answering No below, which leaves at once).
             Do Until Zapy.EOF Or Przerwij = True
                 ' Appending " " makes VB's & operator turn a DBNull field into text instead of
                 ' failing. Txt trims the space away again.
@@ -328,8 +332,9 @@ Partial Public Class FormWeWy
                             If Not PotwOk Then
                                 If MessageBox.Show("Utracono połączenie z kolektorem" & vbCrLf & "Czy kontynuować wysyłanie towarów", "Błąd", MessageBoxButtons.YesNo, MessageBoxIcon.Warning) = DialogResult.No Then
                                     ' Answering No leaves the record loop without sending the
-                                    ' current record. The final wait and the closing commands
-                                    ' still run.
+                                    ' current record. The final wait still runs; as after a
+                                    ' device error, the closing commands do not.
+                                    Przerwij = True
                                     Exit Do
                                 End If
                             End If
@@ -392,7 +397,8 @@ Dalej:
             End If
 
             ' The copy holds every record prepared up to the stop, whether or not the collector
-            ' confirmed it.
+            ' confirmed it. After a stop the collector's database date is not updated, so the
+            ' copy's date does not match it and the next change-only send reads the collector.
             Call ZapiszBazeDoPliku(BazaKol, DataTransm)
 
             Me.BringToFront()
@@ -402,7 +408,7 @@ Dalej:
             Application.DoEvents()
 
             ' The date, program type, backlight and beep commands are sent only if no device error
-            ' stopped the transfer.
+            ' or answer No stopped the transfer.
             If Not Przerwij Then
                 Dim KomuObslugaDaty As String = "."
                 Dim Odebrane As String = ""

@@ -50,7 +50,9 @@ Partial Public Class FormWeWy
                         TabelaKopiiBazy.Rows.Add(Linia.Substring(7, 13), Linia.Substring(7))
                         IleRazyNieBylo = 0
                     End If
-                    ProgressBar1.Value = IleTowPobr
+                    ' The count shown by the last status may be stale or missing, so the bar stops at
+                    ' its maximum instead of failing.
+                    ProgressBar1.Value = Math.Min(IleTowPobr, ProgressBar1.Maximum)
                     LblRodzajTransm.Text = "Pobieranie bazy danych z kolektora " & IleTowPobr & " / " & IleTow
                     Application.DoEvents()
                     IleTowPobr += 1
@@ -478,7 +480,7 @@ Partial Public Class FormWeWy
             LblIleTransakcji.Text = IIf(IleTransakcji >= 0, IleTransakcji, "---")
             LblDataBazyDanychKolekt.Text = IIf(Year(DataBazyDanychKolekt) > 2000, DataBazyDanychKolekt.ToString("yyyy-MM-dd HH:mm:ss"), "---")
             LblDataSystKolektora.Text = IIf(Year(DataSystKolektora) > 2000, DataSystKolektora.ToString("yyyy-MM-dd HH:mm:ss"), "---")
-            If DataSystKolektora.AddMinutes(2) < Now Or DataSystKolektora.AddMinutes(-2) > Now Then
+            If DataSystKolektora < Now.AddMinutes(-2) Or DataSystKolektora > Now.AddMinutes(2) Then
                 'Czas różni sie o więcej niż 2 minuty, należy spytać czy zmienić
                 If MessageBox.Show("Czas systemowy kolektora różni się od czasu w komputerze." & _
                                    vbCrLf & "Czy zaktualizować czas w kolektorze?", "Uwaga", _

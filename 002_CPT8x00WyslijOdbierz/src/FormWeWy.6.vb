@@ -107,10 +107,10 @@ Partial Public Class FormWeWy
                     MessageBox.Show("Błąd otwarcia portu" & vbNewLine & ex.Message, "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End Try
             End If
-            OdBlokujBut()
-            LblRodzajTransm.Text = ""
-            ProgressBar1.Style = ProgressBarStyle.Blocks
         End If
+        OdBlokujBut()
+        LblRodzajTransm.Text = ""
+        ProgressBar1.Style = ProgressBarStyle.Blocks
     End Sub
 
     Public Function PrzetworzOdczyt(ByVal Tresc As String) As Boolean
@@ -286,7 +286,7 @@ Partial Public Class FormWeWy
             Polaczenie.ConnectionTimeout = 3
             Polaczenie.CommandTimeout = 3
             Polaczenie.Open("Driver={Microsoft Access Driver (*.mdb)};Dbq=" _
-                            & BazaDanych & ";Uid=" & Uzytkow & "Pwd=;" & Haslo & ";")
+                            & BazaDanych & ";Uid=" & Uzytkow & ";Pwd=" & Haslo & ";")
             Dim Ado As New ADODB.Recordset
             Dim SQL As String = "SELECT `Id`" & vbNewLine & _
                                 ", `Nr`" & vbNewLine & _
@@ -371,7 +371,7 @@ Partial Public Class FormWeWy
             Polaczenie.ConnectionTimeout = 3
             Polaczenie.CommandTimeout = 3
             Polaczenie.Open("Driver={Microsoft Access Driver (*.mdb)};Dbq=" _
-                            & BazaDanych & ";Uid=" & Uzytkow & "Pwd=;" & Haslo & ";")
+                            & BazaDanych & ";Uid=" & Uzytkow & ";Pwd=" & Haslo & ";")
             Dim Ado As New ADODB.Recordset
             Dim SQL As String = "SELECT `h`.`Id`" & vbNewLine & _
                                 ", True AS `Drukuj`" & vbNewLine & _

@@ -126,6 +126,7 @@ Partial Public Class FormWeWy
         Catch ex As Exception
             MessageBox.Show("Wystąpił błąd podczas przygotowanie wydruku" & vbCrLf & ex.Message, "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        LblProszeCzekac.Visible = False
 
         Try
             SerialPortCom.Close()
@@ -248,6 +249,7 @@ Partial Public Class FormWeWy
         Catch ex As Exception
             MessageBox.Show("Wystąpił błąd podczas przygotowanie wydruku" & vbCrLf & ex.Message, "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
+        LblProszeCzekac.Visible = False
 
         Try
             SerialPortCom.Close()
