@@ -152,6 +152,7 @@ Public Class Konfig_Testy
                 Assert.Equal("5", Ile(Okno.CheckBezEAN, True))
                 Assert.Equal("5", Ile(Okno.CheckUsuniete, True))
                 Okno.RadioTowZGrup.Checked = True
+                Assert.Equal("0", Ile(Okno.CheckKodyDod, True))
                 Okno.CheckedListaGrup.SetItemChecked(0, True)
                 Assert.Equal("3", Ile(Okno.CheckKodyDod, True))
             End Sub)

@@ -715,13 +715,14 @@ Public Class FormKonfig
             Dim o As Object
             ' The first condition starts with " Nazwa = " and later ones with " OR Nazwa = ". Two
             ' ticked groups give "Nazwa = 'A' OR Nazwa = 'B'". Single quotes in a name are doubled
-            ' so the name stays inside the literal.
+            ' so the name stays inside the literal. With no group ticked, no product passes.
             Dim Alternatywa As String = " Nazwa = "
             SQL = " AND T.IdGrupy IN ( SELECT Id FROM Grupy WHERE "
             For Each o In CheckedListaGrup.CheckedItems
                 SQL += Alternatywa & "'" & o.ToString.Replace("'", "''") & "'"
                 Alternatywa = " OR Nazwa = "
             Next
+            If CheckedListaGrup.CheckedItems.Count = 0 Then SQL += "1 = 0"
             SQL += " ) "
         End If
         Return SQL
@@ -757,9 +758,11 @@ Public Class FormKonfig
             TestTow = CInt(Rds.Fields(0).Value)
 
             Rds.Close()
+            DB.Close()
 
         Catch ex As Exception
             If Not BezBledu Then
+                LblProszeCzekac.Visible = False
                 Throw ex
             End If
         End Try
@@ -876,7 +879,7 @@ Public Class FormKonfig
                     While SerialPortCom.BytesToRead > 0
                         t += SerialPortCom.ReadExisting()
                     End While
-                    If t.IndexOf("OK-STATUS") > 0 Then
+                    If t.IndexOf("OK-STATUS") >= 0 Then
                         Dobrze = True
                         Exit While
                     End If
