@@ -44,6 +44,12 @@ Public Class CPT8xPRO_Testy
                      File.ReadAllText(ObokProgramu("ir_read.txt")))
         Assert.False(File.Exists(Dokument))
         Assert.True(File.Exists(Path.Combine(Katalog, "stare", "PZ AP-M8N 130.txt")))
+        ' ir_read.txt cannot be opened: said, and nothing is asked or moved.
+        File.Delete(ObokProgramu("ir_read.txt"))
+        Directory.CreateDirectory(ObokProgramu("ir_read.txt"))
+        File.WriteAllText(Dokument, "123,7" & vbCrLf)
+        Assert.StartsWith("Błąd podczas otwarcia pliku", Okna(Sub() Call New Form1().Show(), Plik:=Dokument).Single())
+        Assert.True(File.Exists(Dokument))
     End Sub
 
     <Fact>

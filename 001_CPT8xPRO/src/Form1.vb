@@ -26,8 +26,9 @@ Public Class Form1
             Katalog = Trim(OdczytParam("Konfiguracja", "Katalog Plików") & " ")
             Katalog = Katalog & "\"
             ' Collapses the doubled separator when the configured path already ends in "\", e.g.
-            ' "C:\Dane\" + "\" back to "C:\Dane\".
-            Katalog = Katalog.Replace("\\", "\")
+            ' "C:\Dane\" + "\" back to "C:\Dane\". The first character is kept, so a network path
+            ' "\\serwer\Dane" keeps its leading "\\".
+            Katalog = Mid(Katalog, 1, 1) & Mid(Katalog, 2).Replace("\\", "\")
             If OdczytParam("Konfiguracja", "Kasuj bez pytania", "Nie") = "Tak" Then
                 KasujBezPytania = True
             Else
@@ -120,6 +121,7 @@ Public Class Form1
             Dim Ilosc As String
             Dim BajtyWiersza() As Byte
             Dim CntZn As Integer
+            Dim BladPrzetwarzania As Boolean = False
 
             Try
                 StrumienPlikuZPZtekstem = System.IO.File.Open(OpenFileDialogPlikImportPZ.FileName, IO.FileMode.Open, IO.FileAccess.Read, IO.FileShare.Read)
@@ -163,6 +165,7 @@ Public Class Form1
                     Next
                 Catch ex As Exception
                     MessageBox.Show("Błąd podczas przetwarzania pliku." & vbCrLf & "(" & ex.Message & ")", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Stop)
+                    BladPrzetwarzania = True
                 End Try
                 ' The source is closed before the move, since the move cannot proceed while this
                 ' stream holds the file.
@@ -175,8 +178,8 @@ Public Class Form1
                 Try
                     ' Moving the file to "stare" keeps it out of the default dialog folder, so it
                     ' is not picked again. If the move fails, for example when a same-named file
-                    ' is already in "stare", it stays in "nowe".
-                    System.IO.File.Move(OpenFileDialogPlikImportPZ.FileName, Katalog & "stare\" & Path.GetFileName(OpenFileDialogPlikImportPZ.FileName))
+                    ' is already in "stare", or the conversion failed, it stays in "nowe".
+                    If Not BladPrzetwarzania Then System.IO.File.Move(OpenFileDialogPlikImportPZ.FileName, Katalog & "stare\" & Path.GetFileName(OpenFileDialogPlikImportPZ.FileName))
                 Catch ex As Exception
                     MessageBox.Show("Błąd podczas przenoszenia pliku do katalogu 'stare'." & vbCrLf & "(" & ex.Message & ")", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Stop)
                 End Try
@@ -567,7 +570,7 @@ Public Class Form1
             DateTime.TryParse(DataSystemowa & " " & CzasSystemowy, ZnacznikCzasu)
             ' Tolerance is 2 minutes either way: a device at 10:03 against a PC at 10:00 triggers
             ' the prompt, 10:01 does not.
-            If ZnacznikCzasu.AddMinutes(2) < Now Or ZnacznikCzasu.AddMinutes(-2) > Now Then
+            If ZnacznikCzasu < Now.AddMinutes(-2) Or ZnacznikCzasu > Now.AddMinutes(2) Then
                 If MessageBox.Show("Czas systemowy kolektora różni się od czasu w komputerze." & vbCrLf & "Czy zaktualizować czas w kolektorze?", "Uwaga", MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
                     ' Date and time go as separate commands, each followed by a 1 s pause before
                     ' the next write.
