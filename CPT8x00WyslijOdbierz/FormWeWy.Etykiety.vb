@@ -40,7 +40,7 @@ Partial Public Class FormWeWy
                 If row.Cells(1).Value = True Then
 
 
-                    Dim Asortyment As String = row.Cells(4).Value & " "
+                    Dim EAN As String = row.Cells(4).Value & " "
                     Dim nazwa As String = row.Cells(2).Value & " "
                     Dim cenadetaliczna As Decimal = row.Cells(3).Value
                     Dim cenazakupu As Decimal = 0
@@ -50,26 +50,26 @@ Partial Public Class FormWeWy
 
                     Dim Vat As String = row.Cells(10).Value & " "
                     Dim JM As String = row.Cells(6).Value & " "
-                    Dim asort As String = row.Cells(5).Value & " "
+                    Dim CKU As String = row.Cells(5).Value & " "
                     Dim przelicz As Decimal = row.Cells(7).Value
                     Dim WysylacUrz As String = " "
                     Dim DataZmiany As String = " "
                     Dim producent As String = row.Cells(11).Value & " "
                     Dim JM2 As String = row.Cells(12).Value & " "
 
-                    If Asortyment.Trim = "" Then Asortyment = asort.Trim Else Asortyment = Asortyment.Trim
+                    If EAN.Trim = "" Then EAN = CKU.Trim Else EAN = EAN.Trim
 
-                    If Asortyment.Length > 13 Then
+                    If EAN.Length > DlugKod Then
                         MessageBox.Show("Kod kreskowy jest za długi", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Else
 
-                        Dim tekst As String = "DRUK-DB:" & Txt(Asortyment.Replace("?", ""), DlugKod) & Txt(nazwa, DlugNazwa) & Num(cenadetaliczna, DlugCenaDet) & Num(cenazakupu, DlugCenaZak) & Txt(stan, DlugStan) & Txt(Vat, DlugVAT) & Txt(JM.Trim, DlugJM) & Txt(asort.Trim, DlugCKU) & Num3(przelicz, DlugPrzelicznik) & Txt(WysylacUrz.Trim, DlugWysylacUrz) & Txt(DataZmiany.Trim, DlugDataZmiany)
+                        Dim tekst As String = "DRUK-DB:" & Txt(EAN.Replace("?", ""), DlugKod) & Txt(nazwa, DlugNazwa) & Num(cenadetaliczna, DlugCenaDet) & Num(cenazakupu, DlugCenaZak) & Txt(stan, DlugStan) & Txt(Vat, DlugVAT) & Txt(JM.Trim, DlugJM) & Txt(CKU.Trim, DlugCKU) & Num3(przelicz, DlugPrzelicznik) & Txt(WysylacUrz.Trim, DlugWysylacUrz) & Txt(DataZmiany.Trim, DlugDataZmiany)
                         tekst &= Txt(producent, DlugProducent)
                         If JM2Wbazie = True Then tekst &= Txt(JM2, DlugJM2)
                         tekst &= vbCr
 
-                        Dim tabA As Byte() = System.Text.Encoding.Default.GetBytes(tekst)
-                        SerialPortCom.Write(tabA, 0, tabA.Length)
+                        Dim Bajty As Byte() = System.Text.Encoding.Default.GetBytes(tekst)
+                        SerialPortCom.Write(Bajty, 0, Bajty.Length)
 
 
                         Dim ticks As Integer = 0
@@ -172,7 +172,7 @@ Partial Public Class FormWeWy
             Dim row As DataGridViewRow = DataGridViewTowary.SelectedRows(0)
 
 
-            Dim Asortyment As String = row.Cells(4).Value & " "
+            Dim EAN As String = row.Cells(4).Value & " "
             Dim nazwa As String = row.Cells(2).Value & " "
             Dim cenadetaliczna As Decimal = row.Cells(3).Value
             Dim cenazakupu As Decimal = 0
@@ -182,28 +182,28 @@ Partial Public Class FormWeWy
 
             Dim Vat As String = row.Cells(10).Value & " "
             Dim JM As String = row.Cells(6).Value & " "
-            Dim asort As String = row.Cells(5).Value & " "
+            Dim CKU As String = row.Cells(5).Value & " "
             Dim przelicz As Decimal = row.Cells(7).Value
             Dim WysylacUrz As String = " "
             Dim DataZmiany As String = " "
             Dim producent As String = row.Cells(11).Value & " "
             Dim JM2 As String = row.Cells(12).Value & " "
 
-            If Asortyment.Trim = "" Then Asortyment = asort.Trim Else Asortyment = Asortyment.Trim
+            If EAN.Trim = "" Then EAN = CKU.Trim Else EAN = EAN.Trim
 
-            If Asortyment.Length > 13 Then
+            If EAN.Length > DlugKod Then
                 MessageBox.Show("Kod kreskowy jest za długi", "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 Exit Try
             End If
 
 
-            Dim tekst As String = "DRUK-DB:" & Txt(Asortyment.Replace("?", ""), DlugKod) & Txt(nazwa, DlugNazwa) & Num(cenadetaliczna, DlugCenaDet) & Num(cenazakupu, DlugCenaZak) & Txt(stan, DlugStan) & Txt(Vat, DlugVAT) & Txt(JM.Trim, DlugJM) & Txt(asort.Trim, DlugCKU) & Num3(przelicz, DlugPrzelicznik) & Txt(WysylacUrz.Trim, DlugWysylacUrz) & Txt(DataZmiany.Trim, DlugDataZmiany)
+            Dim tekst As String = "DRUK-DB:" & Txt(EAN.Replace("?", ""), DlugKod) & Txt(nazwa, DlugNazwa) & Num(cenadetaliczna, DlugCenaDet) & Num(cenazakupu, DlugCenaZak) & Txt(stan, DlugStan) & Txt(Vat, DlugVAT) & Txt(JM.Trim, DlugJM) & Txt(CKU.Trim, DlugCKU) & Num3(przelicz, DlugPrzelicznik) & Txt(WysylacUrz.Trim, DlugWysylacUrz) & Txt(DataZmiany.Trim, DlugDataZmiany)
             tekst &= Txt(producent, DlugProducent)
             If JM2Wbazie = True Then tekst &= Txt(JM2, DlugJM2)
             tekst &= vbCr
 
-            Dim tabA As Byte() = System.Text.Encoding.Default.GetBytes(tekst)
-            SerialPortCom.Write(tabA, 0, tabA.Length)
+            Dim Bajty As Byte() = System.Text.Encoding.Default.GetBytes(tekst)
+            SerialPortCom.Write(Bajty, 0, Bajty.Length)
 
 
             Dim ticks As Integer = 0

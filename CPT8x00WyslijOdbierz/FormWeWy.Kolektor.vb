@@ -25,11 +25,11 @@ Partial Public Class FormWeWy
                 ProgressBar1.Style = ProgressBarStyle.Blocks
             End If
 
-            Dim KlawiszEnterBajt() As Byte = Encoding.Default.GetBytes("SEND-DB" & Chr(13))
-            SerialPortCom.Write(KlawiszEnterBajt, 0, KlawiszEnterBajt.Length)
+            Dim DataPolec() As Byte = Encoding.Default.GetBytes("SEND-DB" & vbCr)
+            SerialPortCom.Write(DataPolec, 0, DataPolec.Length)
             ' ReadLine splits on CR only, matching the CR that ends each device line. Both
             ' settings must be in place before the first ReadLine.
-            SerialPortCom.NewLine = Chr(13)
+            SerialPortCom.NewLine = vbCr
             SerialPortCom.Encoding = System.Text.Encoding.Default
             Dim Linia As String = ""
             Dim JestKoniec As Boolean = False
@@ -47,7 +47,7 @@ Partial Public Class FormWeWy
                         ' to 19 are the 13-character key and the rest is the stored record, so any
                         ' line shorter than 20 characters throws. The exception reaches the caller
                         ' through the rethrow.
-                        TabelaKopiiBazy.Rows.Add(Linia.Substring(7, 13), Linia.Substring(7))
+                        TabelaKopiiBazy.Rows.Add(Linia.Substring(7, DlugKod), Linia.Substring(7))
                         IleRazyNieBylo = 0
                     End If
                     ' The count shown by the last status may be stale or missing, so the bar stops at
@@ -148,7 +148,7 @@ Partial Public Class FormWeWy
                 ' starts at 0 and covers the same 13 characters as Substring(7, 13) in the
                 ' download. A line shorter than 13 characters ends the read with a message and
                 ' leaves a partly filled table.
-                TabelaKopiiBazy.Rows.Add(Linia.Substring(0, 13), Linia)
+                TabelaKopiiBazy.Rows.Add(Linia.Substring(0, DlugKod), Linia)
                 IleObrobionychTow += 1
                 If IleObrobionychTow Mod 10 = 0 Then
                     LblRodzajTransm.Text = "Odczyt kopii bazy danych kolektora " & IleObrobionychTow
@@ -241,7 +241,7 @@ Partial Public Class FormWeWy
             Dim IleRazyNieBylo As Integer = 0
             Dim IleOk As Integer = 0
 
-            Dim DataPolec As Byte() = Encoding.Default.GetBytes("CLEAR-DB" & Chr(13))
+            Dim DataPolec As Byte() = Encoding.Default.GetBytes("CLEAR-DB" & vbCr)
             SerialPortCom.Write(DataPolec, 0, DataPolec.Length)
             ' Up to 100 passes with a 10 ms sleep each. Replies are appended across reads because
             ' the acknowledgment may arrive in pieces.
@@ -262,7 +262,7 @@ Partial Public Class FormWeWy
             ' After clearing, the database date is set to 2000-01-01. StatusKolektora shows dates
             ' up to the year 2000 as "---", and this date never matches the header of an existing
             ' cache file, so the next read downloads again.
-            Dim DataPolec2 As Byte() = Encoding.Default.GetBytes("DATE-DB:2000-01-01 00:00:00" & Chr(13))
+            Dim DataPolec2 As Byte() = Encoding.Default.GetBytes("DATE-DB:2000-01-01 00:00:00" & vbCr)
             SerialPortCom.Write(DataPolec2, 0, DataPolec2.Length)
             Do While IleRazyNieBylo < 100
                 Do While SerialPortCom.BytesToRead > 0
@@ -308,7 +308,7 @@ Partial Public Class FormWeWy
                 SerialPortCom.Open()
             End If
 
-            Dim DataPolec As Byte() = Encoding.Default.GetBytes("CLEAR-TRA" & Chr(13))
+            Dim DataPolec As Byte() = Encoding.Default.GetBytes("CLEAR-TRA" & vbCr)
             SerialPortCom.Write(DataPolec, 0, DataPolec.Length)
             Dim OdebraneZn As String = ""
             Dim IleRazyNieBylo As Integer = 0
@@ -395,7 +395,7 @@ Partial Public Class FormWeWy
                 SerialPortCom.Open()
             End If
             Dim StatusR As String
-            Dim DataPolec As Byte() = Encoding.Default.GetBytes("STATUS" & Chr(13))
+            Dim DataPolec As Byte() = Encoding.Default.GetBytes("STATUS" & vbCr)
             SerialPortCom.Write(DataPolec, 0, DataPolec.Length)
             StatusR = ""
             Dim IleRazyNieBylo As Integer = 0
@@ -414,8 +414,8 @@ Partial Public Class FormWeWy
                 MessageBox.Show("Brak komunikacji z kolektorem", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 Exit Function
             End If
-            Dim Linie As String() = StatusR.Split(Chr(13))
-            Dim NumerProduc As String = ""
+            Dim Linie As String() = StatusR.Split(vbCr)
+            Dim WersjaProgramu As String = ""
             Dim NumerSerKolektora As String = "---"
             Dim IleTowarow As Integer = -1
             Dim IleTransakcji As Integer = -1
@@ -424,9 +424,9 @@ Partial Public Class FormWeWy
             Dim DataBazyKolekt As String = ""
             Dim DatKolekt As String = ""
             Dim GodzKolekt As String = ""
-            ' Chr(58) is the colon. Splitting into at most 2 parts keeps values that contain
+            ' Splitting into at most 2 parts keeps values that contain
             ' colons whole, for example "System time:12:30:00" gives "System time" and "12:30:00".
-            Dim DzialSep As Char() = {Chr(58)}
+            Dim DzialSep As Char() = {":"c}
             For Each Linia As String In Linie
                 ' A line without a colon, or with a non-numeric count, is skipped. The field then
                 ' keeps -1 or an empty string and its label shows "---".
@@ -435,7 +435,7 @@ Partial Public Class FormWeWy
                     If DaneLinii(0) = "S/N" Then
                         NumerSerKolektora = DaneLinii(1)
                     ElseIf DaneLinii(0) = "Program" Then
-                        NumerProduc = DaneLinii(1)
+                        WersjaProgramu = DaneLinii(1)
                     ElseIf DaneLinii(0) = "Records DB" Then
                         IleTowarow = DaneLinii(1)
                     ElseIf DaneLinii(0) = "Transactions" Then
@@ -452,24 +452,24 @@ Partial Public Class FormWeWy
                 Catch ex As Exception
                 End Try
             Next
-            If NumerProduc = "" Then
+            If WersjaProgramu = "" Then
                 MessageBox.Show("Nie rozponano wersji oprogramowania w kolektorze", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 StatusKolektora = False
                 Exit Function
             End If
             If NumerSerKolektora <> "" Then LblNumerSeryjny.Text = NumerSerKolektora
-            LblWersjaProgramu.Text = NumerProduc
-            If NumerProduc.IndexOf("PCM ver.2") = -1 And NumerProduc.IndexOf("EtDruk ver.2") = -1 And NumerProduc.IndexOf("EtDruk ver.3") = -1 Then
+            LblWersjaProgramu.Text = WersjaProgramu
+            If WersjaProgramu.IndexOf("PCM ver.2") = -1 And WersjaProgramu.IndexOf("EtDruk ver.2") = -1 And WersjaProgramu.IndexOf("EtDruk ver.3") = -1 Then
                 MessageBox.Show("Nieobsługiwana wersja oprogramowania w kolektorze", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
                 StatusKolektora = False
                 Exit Function
             End If
-            Dim VerInd As Integer = NumerProduc.IndexOf("ver.")
+            Dim VerInd As Integer = WersjaProgramu.IndexOf("ver.")
             ' The search starts at "ver.", so the leading "P" of "PCM" is not counted. Only a P or
             ' J after the version marker sets the flags.
-            Dim VerInd2 As Integer = NumerProduc.IndexOf("P", VerInd)
+            Dim VerInd2 As Integer = WersjaProgramu.IndexOf("P", VerInd)
             If VerInd2 > 2 Then ProducentWbazie = True Else ProducentWbazie = False
-            Dim VerInd3 As Integer = NumerProduc.IndexOf("J", VerInd)
+            Dim VerInd3 As Integer = WersjaProgramu.IndexOf("J", VerInd)
             If VerInd3 > 2 Then JM2Wbazie = True Else JM2Wbazie = False
 
             Date.TryParse(DataBazyKolekt, DataBazyDanychKolekt)
@@ -486,12 +486,12 @@ Partial Public Class FormWeWy
                                    vbCrLf & "Czy zaktualizować czas w kolektorze?", "Uwaga", _
                                     MessageBoxButtons.YesNo, MessageBoxIcon.Information) = Windows.Forms.DialogResult.Yes Then
 
-                    Dim DataSysPolec As Byte() = Encoding.Default.GetBytes("SYS-DATE:" & Now.ToString("yyyy-MM-dd") & Chr(13))
+                    Dim DataSysPolec As Byte() = Encoding.Default.GetBytes("SYS-DATE:" & Now.ToString("yyyy-MM-dd") & vbCr)
                     SerialPortCom.Write(DataSysPolec, 0, DataSysPolec.Length)
                     Threading.Thread.Sleep(1000)
                     ' The time is read after the one-second pause following the date command, so
                     ' it is current when sent. Neither command waits for an acknowledgment.
-                    Dim GodzPolec As Byte() = Encoding.Default.GetBytes("SYS-TIME:" & Now.ToString("HH:mm:ss") & Chr(13))
+                    Dim GodzPolec As Byte() = Encoding.Default.GetBytes("SYS-TIME:" & Now.ToString("HH:mm:ss") & vbCr)
                     SerialPortCom.Write(GodzPolec, 0, GodzPolec.Length)
                     Threading.Thread.Sleep(1000)
                 End If

@@ -49,9 +49,8 @@ Partial Public Class FormWeWy
                     System.Windows.Forms.Application.DoEvents()
                     ProgressBar1.Style = ProgressBarStyle.Marquee
                     Dim WBajty As Byte()
-                    ' ASCIIEncoding.Default is Encoding.Default, the system ANSI code page, not
-                    ' ASCII. The command must end with a carriage return.
-                    WBajty = System.Text.ASCIIEncoding.Default.GetBytes("SEND-TRA" & Chr(13))
+                    ' The command must end with a carriage return.
+                    WBajty = Encoding.Default.GetBytes("SEND-TRA" & vbCr)
                     SerialPortCom.Write(WBajty, 0, WBajty.Length)
                     Dim Wynik As String = ""
                     Dim w As Integer = 0
@@ -117,7 +116,7 @@ Partial Public Class FormWeWy
         Dim Poprawny As Boolean = True
         ' Records are separated by carriage returns only. Empty entries and the OK-SEND-TRA marker
         ' line are skipped in both passes.
-        Dim Dane As String() = Tresc.Split(Chr(13))
+        Dim Dane As String() = Tresc.Split(vbCr)
         Try
             LblRodzajTransm.Text = "Odbieranie danych - weryfikacja"
             System.Windows.Forms.Application.DoEvents()
@@ -158,11 +157,11 @@ Partial Public Class FormWeWy
                         ' A numbered line without a colon passes the first pass but throws here.
                         ' Any exception in this loop returns False, and files already created for
                         ' earlier documents stay in nowe.
-                        Dim DanaPozycji() As String = DaneDok(1).Split("|"c)
+                        Dim Pola() As String = DaneDok(1).Split("|"c)
                         ' A DOK line needs at least four fields: DOK|type|name|suffix. Each DOK
                         ' line closes the previous file, so positions always go to the most recent
                         ' document.
-                        If DanaPozycji.Length > 3 AndAlso DanaPozycji(0) = "DOK" Then
+                        If Pola.Length > 3 AndAlso Pola(0) = "DOK" Then
                             If Otwarty Then
                                 Otwarty = False
                                 Strm.Close()
@@ -170,31 +169,31 @@ Partial Public Class FormWeWy
                             IluDokmntow += 1
                             ' With an unknown document type, no file is opened. Its POZ lines are
                             ' still counted but are not written anywhere.
-                            Select Case DanaPozycji(1)
+                            Select Case Pola(1)
                                 Case "Inwentaryzacja", "Inwent.", "Inwent"
-                                    NazwaPliku = KatalogPlikow & "nowe\Inw. " & NazPliku(DanaPozycji(2).Trim()) & " " & NazPliku(DanaPozycji(3)) & ".txt"
+                                    NazwaPliku = KatalogPlikow & "nowe\Inw. " & NazPliku(Pola(2).Trim()) & " " & NazPliku(Pola(3)) & ".txt"
                                     SprawdzNazwePliku(NazwaPliku)
                                     ' FileShare.Read lets other programs read the file while it is
                                     ' still being written.
                                     Strm = File.Open(NazwaPliku, FileMode.Create, FileAccess.Write, FileShare.Read)
                                     Otwarty = True
                                 Case "PZ"
-                                    Dim NazPlik As String = KatalogPlikow & "nowe\PZ " & NazPliku(DanaPozycji(2).Trim()) & " " & NazPliku(DanaPozycji(3)) & ".txt"
-                                    SprawdzNazwePliku(NazPlik)
-                                    Strm = File.Open(NazPlik, FileMode.Create, FileAccess.Write, FileShare.Read)
+                                    NazwaPliku = KatalogPlikow & "nowe\PZ " & NazPliku(Pola(2).Trim()) & " " & NazPliku(Pola(3)) & ".txt"
+                                    SprawdzNazwePliku(NazwaPliku)
+                                    Strm = File.Open(NazwaPliku, FileMode.Create, FileAccess.Write, FileShare.Read)
                                     Otwarty = True
                                 Case "Własny dok.", "Własny", "Wlasny"
-                                    NazwaPliku = KatalogPlikow & "nowe\" & NazPliku(DanaPozycji(2).Trim()) & " " & NazPliku(DanaPozycji(3)) & ".txt"
+                                    NazwaPliku = KatalogPlikow & "nowe\" & NazPliku(Pola(2).Trim()) & " " & NazPliku(Pola(3)) & ".txt"
                                     SprawdzNazwePliku(NazwaPliku)
                                     Strm = File.Open(NazwaPliku, FileMode.Create, FileAccess.Write, FileShare.Read)
                                     Otwarty = True
                             End Select
-                        ElseIf DanaPozycji.Length > 2 AndAlso DanaPozycji(0) = "POZ" Then
+                        ElseIf Pola.Length > 2 AndAlso Pola(0) = "POZ" Then
                             IluPozycji += 1
                             If Otwarty Then
                                 ' Position text is written in the system ANSI code page, the same
                                 ' encoding used for commands sent to the collector.
-                                Dim TablicaBajtow As Byte() = ASCIIEncoding.Default.GetBytes(DanaPozycji(1) & "," & DanaPozycji(2) & vbNewLine)
+                                Dim TablicaBajtow As Byte() = Encoding.Default.GetBytes(Pola(1) & "," & Pola(2) & vbNewLine)
                                 Strm.Write(TablicaBajtow, 0, TablicaBajtow.Length)
                             End If
                         End If
@@ -211,7 +210,7 @@ Partial Public Class FormWeWy
             End If
         End If
         Return Poprawny
-    End Function '
+    End Function
 
     Public Function NazPliku(ByVal Nazwa As String) As String
         ' This replaces characters Windows forbids in file names with lookalikes, so "12/3"
@@ -219,7 +218,7 @@ Partial Public Class FormWeWy
         ' already split on it.
         Return Nazwa.Replace("\", "_").Replace("/", "-").Replace(":", ";").Replace("*", "#").Replace("?", "_") _
                     .Replace("""", "'").Replace("<", "{").Replace(">", "}")
-    End Function '
+    End Function
 
     Private Sub SprawdzNazwePliku(ByRef NazwaPliku As String)
         Dim Katalog As String
@@ -228,20 +227,18 @@ Partial Public Class FormWeWy
         ' 1.txt" becomes "PZ X 1 - kopia 1.txt", then "... kopia 2.txt". The existing file is
         ' therefore never overwritten by FileMode.Create.
         If File.Exists(NazwaPliku) Then
-            Dim Numer As String = 1
+            Dim Numer As Integer = 1
             Dim Rozszerzenie As String = Path.GetExtension(NazwaPliku)
             Dim NazPlikBezRoz As String = Path.GetFileNameWithoutExtension(NazwaPliku)
             Katalog = Path.GetDirectoryName(NazwaPliku)
             NowaNazwa = Katalog & "\" & NazPlikBezRoz & " - kopia " & Numer & Rozszerzenie
             While File.Exists(NowaNazwa)
-                ' Numer is a String, so this adds numerically through late binding ("1" + 1 gives
-                ' 2). It depends on Option Strict being off.
                 Numer += 1
                 NowaNazwa = Katalog & "\" & NazPlikBezRoz & " - kopia " & Numer & Rozszerzenie
             End While
             NazwaPliku = NowaNazwa
         End If
-    End Sub '
+    End Sub
 
     Private Sub ButWysun_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButWysun.Click
         If ButWysun.Text = "<" Then
@@ -255,25 +252,25 @@ Partial Public Class FormWeWy
             ButWysun.Text = "<"
             PanelWysuwany.Left += PanelWysuwany.Width - ButWysun.Left - ButWysun.Width
         End If
-    End Sub '
+    End Sub
 
     Private Sub CheckKodyKrotkie_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckKodyKrotkie.CheckedChanged
         ' The two options exclude each other. Unchecking the other box raises its handler with
         ' Checked False, so the handlers do not loop.
         If CheckKodyKrotkie.Checked Then CheckBezEAN.Checked = False
-    End Sub '
+    End Sub
 
     Private Sub CheckBezEAN_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBezEAN.CheckedChanged
         If CheckBezEAN.Checked Then CheckKodyKrotkie.Checked = False
-    End Sub '
+    End Sub
 
     Private Sub RadioTow_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioTowZGrup.CheckedChanged, RadioTowWszyst.CheckedChanged
         CheckedListaGrup.Enabled = RadioTowZGrup.Checked
-    End Sub '
+    End Sub
 
     Private Sub Promocje_Changed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DateTimePromocjeDo.ValueChanged, DateTimePromocjeOd.ValueChanged, CheckTylkoAktywneProm.CheckedChanged
         ListaPromocji()
-    End Sub '
+    End Sub
 
     Private Sub ListaPromocji()
         ' Value-change events fire while the form is being set up, and this guard keeps them from
@@ -332,13 +329,13 @@ Partial Public Class FormWeWy
 
         End Try
         ListaTowarowPromocyjnych()
-    End Sub '
+    End Sub
 
     Public Function DoDb(ByRef DataCzas As DateTimePicker) As String
         ' The slashes are escaped so they stay literal whatever the locale's date separator is.
         ' Access SQL reads the literal month first, with a two-digit year.
         Return DataCzas.Value.ToString("#MM\/dd\/yy#")
-    End Function '
+    End Function
 
     Private Sub SplitContainerPromocje_MouseDoubleClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SplitContainerPromocje.MouseDoubleClick
         If SplitContainerPromocje.Orientation = Orientation.Horizontal Then
@@ -356,7 +353,7 @@ Partial Public Class FormWeWy
 
     Private Sub DataGridViewPromocje_CellEnter(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridViewPromocje.CellEnter, DataGridViewPromocje.SelectionChanged
         ListaTowarowPromocyjnych()
-    End Sub '
+    End Sub
 
     Private Sub ListaTowarowPromocyjnych()
         If Not Zaladowane Then Exit Sub
@@ -435,7 +432,7 @@ Partial Public Class FormWeWy
             CheckOdznacz.Checked = True
         Catch ex As Exception
         End Try
-    End Sub '
+    End Sub
 
     Private Sub CheckOdznacz_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckOdznacz.CheckedChanged
         If CheckOdznacz.Checked Then
@@ -447,6 +444,6 @@ Partial Public Class FormWeWy
             ' Column 1 is the Drukuj print flag, and every row follows the box.
             Wier.Cells(1).Value = CheckOdznacz.Checked
         Next
-    End Sub '
+    End Sub
 
 End Class

@@ -78,9 +78,9 @@ Partial Public Class FormWeWy
             End If
             ' If decryption throws, the password is left empty and the connection is tried without
             ' one.
-            Dim y As New Szyfrowanie  ' Aby utworzyć obiekt
+            Dim Enc As New Szyfrowanie
             Try
-                Haslo = y.Decrypt(OdczytParam("Konfiguracja", "Pass", ""))
+                Haslo = Enc.Decrypt(OdczytParam("Konfiguracja", "Pass", ""))
             Catch ex As Exception
                 Haslo = ""
             End Try
@@ -339,12 +339,12 @@ Partial Public Class FormWeWy
     Private Function DajGrupy() As String
         Dim GrupyWarunki As String = ""
         If RadioTowZGrup.Checked And CheckedListaGrup.Items.Count > 0 Then
-            Dim Zapodajnik As Object
-            Dim Nazwa As String = " Nazwa = "
+            Dim Grupa As Object
+            Dim Alternatywa As String = " Nazwa = "
             GrupyWarunki = " AND T.IdGrupy IN ( SELECT Id FROM Grupy WHERE "
-            For Each Zapodajnik In CheckedListaGrup.CheckedItems
-                GrupyWarunki &= Nazwa & "'" & Zapodajnik.ToString.Replace("'", "''") & "'"
-                Nazwa = " OR Nazwa = "
+            For Each Grupa In CheckedListaGrup.CheckedItems
+                GrupyWarunki &= Alternatywa & "'" & Grupa.ToString.Replace("'", "''") & "'"
+                Alternatywa = " OR Nazwa = "
             Next
             If CheckedListaGrup.CheckedItems.Count = 0 Then GrupyWarunki &= "1 = 0"
             GrupyWarunki &= " ) "

@@ -60,16 +60,16 @@ Partial Public Class FormWeWy
     End Function
     Private Function Num(ByVal Liczba As Decimal, ByVal Dlugosc As Integer) As String
         ' Same format as Num, then padded or cut to Dlugosc, e.g. Num(12.5D, 7) gives "12.50  ".
-        Num = Mid(Liczba.ToString("0.00").Replace(",", ".").Replace(Chr(9), " ").Replace(Chr(13), " ").Replace(Chr(10), " ").Replace("  ", " ").Replace("  ", " ").Trim & StrDup(Dlugosc, " "), 1, Dlugosc)
+        Num = Mid(Liczba.ToString("0.00").Replace(",", ".").Replace(vbTab, " ").Replace(vbCr, " ").Replace(vbLf, " ").Replace("  ", " ").Replace("  ", " ").Trim & StrDup(Dlugosc, " "), 1, Dlugosc)
     End Function
     Private Function Num3(ByVal Liczba As Decimal, ByVal Dlugosc As Integer) As String
-        Num3 = Mid(Liczba.ToString("0.000").Replace(",", ".").Replace(Chr(9), " ").Replace(Chr(13), " ").Replace(Chr(10), " ").Replace("  ", " ").Replace("  ", " ").Trim & StrDup(Dlugosc, " "), 1, Dlugosc)
+        Num3 = Mid(Liczba.ToString("0.000").Replace(",", ".").Replace(vbTab, " ").Replace(vbCr, " ").Replace(vbLf, " ").Replace("  ", " ").Replace("  ", " ").Trim & StrDup(Dlugosc, " "), 1, Dlugosc)
     End Function
     Private Function Txt(ByVal Tresc As String, ByVal Dlugosc As Integer) As String
         ' Tabs, CR and LF become spaces because a CR ends a record on the wire. The two passes
         ' collapse runs of up to four spaces into one. The result is padded and cut to exactly
-        ' Dlugosc characters, e.g. Txt("Ab" & Chr(9) & "c", 6) gives "Ab c  ".
-        Txt = Mid(Tresc.Replace(Chr(9), " ").Replace(Chr(13), " ").Replace(Chr(10), " ").Replace("  ", " ").Replace("  ", " ").Trim & StrDup(Dlugosc, " "), 1, Dlugosc)
+        ' Dlugosc characters, e.g. Txt("Ab" & vbTab & "c", 6) gives "Ab c  ".
+        Txt = Mid(Tresc.Replace(vbTab, " ").Replace(vbCr, " ").Replace(vbLf, " ").Replace("  ", " ").Replace("  ", " ").Trim & StrDup(Dlugosc, " "), 1, Dlugosc)
     End Function
 
     ''' <summary>
@@ -78,7 +78,7 @@ Partial Public Class FormWeWy
     ''' </summary>
     Private Sub Wyslij(ByVal TypTransm As TypTransmisji)
         BlokujBut()
-        Dim BaDa As New ADODB.Connection
+        Dim Polaczenie As New ADODB.Connection
         Dim SQL As String
         Dim SQLKonc As String
         Dim DataTransm As DateTime
@@ -86,10 +86,10 @@ Partial Public Class FormWeWy
             LblRodzajTransm.Text = "Nawiązywanie połączenia z bazą"
             ProgressBar1.Style = ProgressBarStyle.Marquee
             Application.DoEvents()
-            BaDa.ConnectionTimeout = 3
-            BaDa.CommandTimeout = 20
-            BaDa.Open("Driver={Microsoft Access Driver (*.mdb)};Dbq=" & BazaDanych & ";Uid=" & Uzytkow & ";Pwd=" & Haslo & ";")
-            If BaDa Is Nothing Then
+            Polaczenie.ConnectionTimeout = 3
+            Polaczenie.CommandTimeout = 20
+            Polaczenie.Open("Driver={Microsoft Access Driver (*.mdb)};Dbq=" & BazaDanych & ";Uid=" & Uzytkow & ";Pwd=" & Haslo & ";")
+            If Polaczenie Is Nothing Then
                 OdBlokujBut()
                 LblRodzajTransm.Text = ""
                 ProgressBar1.Style = ProgressBarStyle.Blocks
@@ -137,7 +137,7 @@ Partial Public Class FormWeWy
             ' The time is taken before the data is read, so the date stamped on the collector and
             ' on the saved copy is no later than the data itself.
             DataTransm = Now
-            Zapy.Open(SQLKonc, BaDa)
+            Zapy.Open(SQLKonc, Polaczenie)
             Dim WszystkichTowarow As Integer = CInt(Zapy.Fields(0).Value)
             Zapy.Close()
 
@@ -179,7 +179,7 @@ Partial Public Class FormWeWy
             ProgressBar1.Maximum = WszystkichTowarow
             Application.DoEvents()
 
-            Zapy.Open(SQL, BaDa)
+            Zapy.Open(SQL, Polaczenie)
             ' An empty result ends the transfer before the port is opened.
             If Zapy.EOF Then
                 MessageBox.Show("Brak danych do wysłania", "Informacja", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -245,7 +245,7 @@ Partial Public Class FormWeWy
                 Producent = Zapy.Fields.Item("producent").Value & " "
                 JM2 = Zapy.Fields.Item("jm2").Value & " "
 
-                If EAN.Length > 13 Then
+                If EAN.Length > DlugKod Then
                     ' Codes longer than 13 characters are reported and skipped, but they still
                     ' count towards the progress.
                     Call ZaDlugiKod(EAN, Nazwa)
@@ -279,25 +279,25 @@ Partial Public Class FormWeWy
                     If WRekordzieAkt(1) = Rekord.Substring(7) Then
                         Aktualizacja = False
                     Else
-                        BazaKol.Rows(BazaKol.Rows.IndexOf(WRekordzieAkt))(1) = Rekord.Substring(7)
+                        WRekordzieAkt(1) = Rekord.Substring(7)
                     End If
                 End If
                 Rekord = Rekord & vbCr
 
 
                 If Aktualizacja Then
-                    Dim Bity() As Byte = System.Text.Encoding.Default.GetBytes(Rekord)
+                    Dim Bajty() As Byte = System.Text.Encoding.Default.GetBytes(Rekord)
 
                     Dim Odp As String = ""
                     Dim PotwOk As Boolean = False
-                    Dim IleZnakow As Integer = 0
+                    Dim Powt As Integer = 0
 
                     If PierwsWyslany Then
                         ' The reply to the previous record is awaited here, just before the next
                         ' one is written, so a record is normally confirmed before the next goes
                         ' out. The reply to the last record is collected after the loop. The wait
                         ' gives up after 400 polls of at least 1 ms each.
-                        Do While LiczbaWyslanychRekordow > 0 AndAlso IleZnakow < 400
+                        Do While LiczbaWyslanychRekordow > 0 AndAlso Powt < 400
                             Do While SerialPortCom.BytesToRead > 0
                                 Odp &= SerialPortCom.ReadExisting
                             Loop
@@ -325,7 +325,7 @@ Partial Public Class FormWeWy
                             Thread.Sleep(1)
                             ' Counts polling rounds that ended without a recognised reply.
                             LiczbaBledow += 1
-                            IleZnakow += 1
+                            Powt += 1
                         Loop
 
                         If LiczbaWyslanychRekordow > 0 Then
@@ -341,7 +341,7 @@ Partial Public Class FormWeWy
                         End If
                     End If
 
-                    SerialPortCom.Write(Bity, 0, Bity.Length)
+                    SerialPortCom.Write(Bajty, 0, Bajty.Length)
                     PierwsWyslany = True
                 End If
 
@@ -355,10 +355,10 @@ Dalej:
 
             ' Collects the reply to the last record written, which no later iteration waits for.
             If PierwsWyslany Then
-                Dim IleZnakow As Integer = 0
+                Dim Powt As Integer = 0
                 Dim Odp As String = ""
                 Dim PotwOk As Boolean = False
-                Do While LiczbaWyslanychRekordow > 0 AndAlso IleZnakow < 400
+                Do While LiczbaWyslanychRekordow > 0 AndAlso Powt < 400
                     Do While SerialPortCom.BytesToRead > 0
                         Odp &= SerialPortCom.ReadExisting
                     Loop
@@ -383,7 +383,7 @@ Dalej:
                     End If
                     Thread.Sleep(1)
                     LiczbaBledow += 1
-                    IleZnakow += 1
+                    Powt += 1
                 Loop
 
                 If LiczbaWyslanychRekordow > 0 Then
@@ -410,19 +410,19 @@ Dalej:
             ' The date, program type, backlight and beep commands are sent only if no device error
             ' or answer No stopped the transfer.
             If Not Przerwij Then
-                Dim KomuObslugaDaty As String = "."
+                Dim KomunikatDaty As String = "."
                 Dim Odebrane As String = ""
                 Dim Powt As Integer = 0
                 If DataTransm <> Date.MinValue Then
-                    KomuObslugaDaty = ", ale nie potwierdzono aktualizacji daty bazy danych w kolektorze."
-                    Dim CmdPrz As Byte() = System.Text.Encoding.Default.GetBytes("DATE-DB:" & DataTransm.ToString("yyyy-MM-dd HH:mm:ss") & vbCr)
-                    SerialPortCom.Write(CmdPrz, 0, CmdPrz.Length)
+                    KomunikatDaty = ", ale nie potwierdzono aktualizacji daty bazy danych w kolektorze."
+                    Dim CmdDataBazy As Byte() = System.Text.Encoding.Default.GetBytes("DATE-DB:" & DataTransm.ToString("yyyy-MM-dd HH:mm:ss") & vbCr)
+                    SerialPortCom.Write(CmdDataBazy, 0, CmdDataBazy.Length)
                     Do While Powt < 100
                         Do While SerialPortCom.BytesToRead > 0
                             Odebrane &= SerialPortCom.ReadExisting
                         Loop
                         If Odebrane.IndexOf("OK-DATE-DB") >= 0 Then
-                            KomuObslugaDaty = ", data bazy danych w kolektorze zaktualizowana."
+                            KomunikatDaty = ", data bazy danych w kolektorze zaktualizowana."
                             Exit Do
                         End If
                         Thread.Sleep(10)
@@ -449,7 +449,7 @@ Dalej:
                     Thread.Sleep(10)
                     Powt += 1
                 Loop
-                If Not PotwPrzyjeto Then KomuObslugaDaty = KomuObslugaDaty & vbCrLf & "Brak potwierdzenia aktualizacji rodzaju programu magazynowego"
+                If Not PotwPrzyjeto Then KomunikatDaty = KomunikatDaty & vbCrLf & "Brak potwierdzenia aktualizacji rodzaju programu magazynowego"
 
                 Call StatusKolektora()
 
@@ -501,7 +501,7 @@ Dalej:
                     Loop
                 End If
 
-                MessageBox.Show("Transmisja zakończona pomyślnie" & KomuObslugaDaty & vbCrLf & _
+                MessageBox.Show("Transmisja zakończona pomyślnie" & KomunikatDaty & vbCrLf & _
                 "Liczba towarów dodanych: " & LiczbaDodanych & vbCrLf & _
                 "Liczba towarów zaktualizowanych: " & LiczbaZaktual, _
                 "Informacja", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -517,7 +517,7 @@ Dalej:
             End Try
 
             Try
-                BaDa.Close()
+                Polaczenie.Close()
                 GoTo Koniec
             Catch ex As Exception
 

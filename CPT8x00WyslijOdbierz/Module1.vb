@@ -17,11 +17,11 @@ Module Module1
     End Function
     Friend Sub ZapiszParam(ByVal Grupa As String, ByVal NazwaParam As String, ByVal WartoscParam As String)
         Try
-            Dim registryKey As RegistryKey
+            Dim Klucz As RegistryKey
             ' Paths here must match OdczytParam and UsunParam character for character. VB strings
             ' have no escapes, so each "\\" stays two characters.
-            registryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & Grupa, RegistryKeyPermissionCheck.ReadWriteSubTree)
-            registryKey.SetValue(NazwaParam, WartoscParam)
+            Klucz = Registry.CurrentUser.CreateSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & Grupa, RegistryKeyPermissionCheck.ReadWriteSubTree)
+            Klucz.SetValue(NazwaParam, WartoscParam)
         Catch ex As Exception
             Throw ex
         End Try
@@ -29,14 +29,14 @@ Module Module1
     Friend Function OdczytParam(ByVal Grupa As String, ByVal NazwaParam As String, ByVal WartoscDomyslna As String) As String
         'Odczytuje i zwraca wartość parametru z Rejestru Systemowego.
         Try
-            Dim registryKey As RegistryKey
+            Dim Klucz As RegistryKey
             ' The key is opened read-only and never created here. If it is absent, the default is
             ' returned.
-            registryKey = Registry.CurrentUser.OpenSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & Grupa, False)
-            If registryKey Is Nothing Then
+            Klucz = Registry.CurrentUser.OpenSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & Grupa, False)
+            If Klucz Is Nothing Then
                 Return WartoscDomyslna
             Else
-                Return CStr(registryKey.GetValue(NazwaParam, WartoscDomyslna))
+                Return CStr(Klucz.GetValue(NazwaParam, WartoscDomyslna))
             End If
         Catch ex As Exception
             Throw ex
@@ -44,11 +44,11 @@ Module Module1
     End Function
     Sub UsunParam(ByVal Grupa As String, ByVal NazwaParam As String)
         Try
-            Dim registryKey As RegistryKey
+            Dim Klucz As RegistryKey
             ' CreateSubKey creates the key if it is missing. DeleteValue with False does not throw
             ' when the value is absent.
-            registryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & Grupa, RegistryKeyPermissionCheck.ReadWriteSubTree)
-            registryKey.DeleteValue(NazwaParam, False)
+            Klucz = Registry.CurrentUser.CreateSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & Grupa, RegistryKeyPermissionCheck.ReadWriteSubTree)
+            Klucz.DeleteValue(NazwaParam, False)
         Catch ex As Exception
             Throw ex
         End Try
@@ -73,17 +73,17 @@ Module Module1
         End If
     End Sub
     Public Sub OdczytajPoz(ByRef Formul As Form)
-        Dim leftTemp As Integer = Formul.Left
-        Dim topTemp As Integer = Formul.Top
-        Dim widthTemp As Integer = Formul.Width
-        Dim heightTemp As Integer = Formul.Height
+        Dim Lewo As Integer = Formul.Left
+        Dim Gora As Integer = Formul.Top
+        Dim Szer As Integer = Formul.Width
+        Dim Wys As Integer = Formul.Height
         Try
             ' Non-numeric stored text fails the implicit conversion, and the Catch below restores
             ' the current bounds.
-            Formul.Left = GetSetting(NazwaApl, Formul.Name, "Left", CStr(leftTemp))
-            Formul.Top = GetSetting(NazwaApl, Formul.Name, "Top", CStr(topTemp))
-            Formul.Width = GetSetting(NazwaApl, Formul.Name, "Width", CStr(widthTemp))
-            Formul.Height = GetSetting(NazwaApl, Formul.Name, "Height", CStr(heightTemp))
+            Formul.Left = GetSetting(NazwaApl, Formul.Name, "Left", CStr(Lewo))
+            Formul.Top = GetSetting(NazwaApl, Formul.Name, "Top", CStr(Gora))
+            Formul.Width = GetSetting(NazwaApl, Formul.Name, "Width", CStr(Szer))
+            Formul.Height = GetSetting(NazwaApl, Formul.Name, "Height", CStr(Wys))
             ' WindowState is restored only for these names. With no saved state, "" fails to
             ' convert and the Catch forces Normal.
             Select Case Formul.Name
@@ -92,22 +92,22 @@ Module Module1
                 Case ""
             End Select
         Catch ex As Exception
-            Formul.Left = leftTemp
-            Formul.Top = topTemp
-            Formul.Width = widthTemp
-            Formul.Height = heightTemp
+            Formul.Left = Lewo
+            Formul.Top = Gora
+            Formul.Width = Szer
+            Formul.Height = Wys
             Formul.WindowState = FormWindowState.Normal
         End Try
     End Sub
     Public Sub OdczytajTylkoPoz(ByRef Formul As Form)
-        Dim leftTemp As Integer = Formul.Left
-        Dim topTemp As Integer = Formul.Top
+        Dim Lewo As Integer = Formul.Left
+        Dim Gora As Integer = Formul.Top
         Try
-            Formul.Left = GetSetting(NazwaApl, Formul.Name, "Left", CStr(leftTemp))
-            Formul.Top = GetSetting(NazwaApl, Formul.Name, "Top", CStr(topTemp))
+            Formul.Left = GetSetting(NazwaApl, Formul.Name, "Left", CStr(Lewo))
+            Formul.Top = GetSetting(NazwaApl, Formul.Name, "Top", CStr(Gora))
         Catch ex As Exception
-            Formul.Left = leftTemp
-            Formul.Top = topTemp
+            Formul.Left = Lewo
+            Formul.Top = Gora
         End Try
     End Sub
     
