@@ -114,9 +114,9 @@ Public Class Form1
             Dim StrumienPlikuZPZtekstem As System.IO.Stream = Nothing
             Dim Bufor() As Byte
             Dim BuforTekst As String
-            Dim StrumienNapisDoKCF As String
+            Dim WierszDoKCF As String
             Dim WierszeNapisyArr() As String
-            Dim WierszEsArr() As String
+            Dim PolaWiersza() As String
             Dim NumerKodu As String
             Dim Ilosc As String
             Dim BajtyWiersza() As Byte
@@ -133,18 +133,18 @@ Public Class Form1
                 Try
                     ReDim Bufor(4095)
                     BuforTekst = ""
-                    StrumienNapisDoKCF = ""
+                    WierszDoKCF = ""
                     CntZn = StrumienPlikuZPZtekstem.Read(Bufor, 0, Bufor.Length)
                     Do While CntZn > 0
                         BuforTekst = BuforTekst & System.Text.Encoding.Default.GetString(Bufor, 0, CntZn)
                         CntZn = StrumienPlikuZPZtekstem.Read(Bufor, 0, Bufor.Length)
                     Loop
                     WierszeNapisyArr = BuforTekst.Split(vbCrLf)
-                    For Each WierszEs In WierszeNapisyArr
-                        WierszEsArr = WierszEs.Split(",")
-                        If WierszEsArr.Length >= 2 Then
-                            NumerKodu = WierszEsArr(0).Replace(vbCr, "").Replace(vbLf, "")
-                            Ilosc = WierszEsArr(1).Replace(vbCr, "").Replace(vbLf, "")
+                    For Each Wiersz In WierszeNapisyArr
+                        PolaWiersza = Wiersz.Split(",")
+                        If PolaWiersza.Length >= 2 Then
+                            NumerKodu = PolaWiersza(0).Replace(vbCr, "").Replace(vbLf, "")
+                            Ilosc = PolaWiersza(1).Replace(vbCr, "").Replace(vbLf, "")
                             If NumerKodu.Length > 13 Then
                                 MessageBox.Show("Wystąpił kod dłuższy niż 13 znaków i zostanie pominięty." & vbCrLf & "Kod: " & NumerKodu & vbCrLf & "Ilość: " & Ilosc, "Uwaga", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                             Else
@@ -156,8 +156,8 @@ Public Class Form1
                                     ' "01234567890123" is 14 long and is skipped above; code
                                     ' "5901234" with quantity "12" gives 16 spaces + ",5901234
                                     ' ,12   ,     " + CRLF, 42 characters before CRLF.
-                                    StrumienNapisDoKCF = StrDup(16, " ") & "," & NumerKodu & StrDup(13 - Len(NumerKodu), " ") & "," & Ilosc & StrDup(5 - Len(Ilosc), " ") & "," & StrDup(5, " ") & vbCrLf
-                                    BajtyWiersza = System.Text.Encoding.Default.GetBytes(StrumienNapisDoKCF)
+                                    WierszDoKCF = StrDup(16, " ") & "," & NumerKodu & StrDup(13 - Len(NumerKodu), " ") & "," & Ilosc & StrDup(5 - Len(Ilosc), " ") & "," & StrDup(5, " ") & vbCrLf
+                                    BajtyWiersza = System.Text.Encoding.Default.GetBytes(WierszDoKCF)
                                     StrumienKCFirma.Write(BajtyWiersza, 0, BajtyWiersza.Length)
                                 End If
                             End If
@@ -376,7 +376,7 @@ Public Class Form1
         If PrzetworzOdczyt Then
             Dim FS As System.IO.FileStream = Nothing
             Dim JestPlik As Boolean = False 'Jest plik PZ lub Inw.
-            Dim List() As Byte
+            Dim Bajty() As Byte
             Dim ListaPOZ() As String
             Dim ListaROZP() As String
             Dim IleDOK As Integer = 0
@@ -423,8 +423,8 @@ Public Class Form1
                             ' written.
                             IleWierszy = IleWierszy + 1
                             If JestPlik Then
-                                List = System.Text.Encoding.Default.GetBytes(ListaPOZ(1) & "," & ListaPOZ(2) & vbCrLf)
-                                FS.Write(List, 0, List.Length)
+                                Bajty = System.Text.Encoding.Default.GetBytes(ListaPOZ(1) & "," & ListaPOZ(2) & vbCrLf)
+                                FS.Write(Bajty, 0, Bajty.Length)
                             End If
                         End If
                     End If
@@ -452,8 +452,8 @@ Public Class Form1
 
     Private Sub SprawdzNazwePliku(ByRef NazwaPliku As String)
         If System.IO.File.Exists(NazwaPliku) Then
-            Dim KNum = 1
-            Dim Num2 As String
+            Dim Numer = 1
+            Dim NowaNazwa As String
             Dim Ext As String
             Dim Kat As String
             Dim Naz As String
@@ -461,12 +461,12 @@ Public Class Form1
             Ext = Path.GetExtension(NazwaPliku)
             Naz = Path.GetFileNameWithoutExtension(NazwaPliku)
             Kat = Path.GetDirectoryName(NazwaPliku)
-            Num2 = Kat & "\" & Naz & " - kopia " & KNum & Ext
-            Do While System.IO.File.Exists(Num2)
-                KNum = KNum + 1 ' Przyjmij następną liczbę.
-                Num2 = Kat & "\" & Naz & " - kopia " & KNum & Ext
+            NowaNazwa = Kat & "\" & Naz & " - kopia " & Numer & Ext
+            Do While System.IO.File.Exists(NowaNazwa)
+                Numer = Numer + 1 ' Przyjmij następną liczbę.
+                NowaNazwa = Kat & "\" & Naz & " - kopia " & Numer & Ext
             Loop
-            NazwaPliku = Num2
+            NazwaPliku = NowaNazwa
         End If
     End Sub
 
