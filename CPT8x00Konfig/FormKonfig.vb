@@ -798,10 +798,10 @@ Public Class FormKonfig
     Friend Sub ZapiszParam(ByVal Grupa As String, ByVal NazwaParam As String, ByVal WartoscParam As String)
 
         Try
-            Dim RegistryKey As RegistryKey = _
+            Dim Klucz As RegistryKey = _
                 Registry.CurrentUser.CreateSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & _
                 Grupa, RegistryKeyPermissionCheck.ReadWriteSubTree)
-            RegistryKey.SetValue(NazwaParam, WartoscParam)
+            Klucz.SetValue(NazwaParam, WartoscParam)
         Catch Exc As Exception
             Throw Exc
         End Try
@@ -815,13 +815,13 @@ Public Class FormKonfig
     Friend Function OdczytParam(ByVal Grupa As String, ByVal NazwaParam As String, _
                                 ByVal WartoscDomyslna As String) As String
         Try
-            Dim RegistryKey As RegistryKey = _
+            Dim Klucz As RegistryKey = _
                 Registry.CurrentUser.OpenSubKey("SOFTWARE\\PELRIMEX\\" & NazwaApl & "\\" & _
                 Grupa, False)
-            If RegistryKey Is Nothing Then
+            If Klucz Is Nothing Then
                 Return WartoscDomyslna
             Else
-                Return CStr(RegistryKey.GetValue(NazwaParam, WartoscDomyslna))
+                Return CStr(Klucz.GetValue(NazwaParam, WartoscDomyslna))
             End If
         Catch Exc As Exception
             Throw Exc
@@ -870,16 +870,16 @@ Public Class FormKonfig
             SerialPortCom.Open()
 
             Try
-                Dim t As String = ""
+                Dim Odpowiedz As String = ""
                 Dim Wait As Integer
                 Dim Dobrze As Boolean = False
                 Wait = 0
                 SerialPortCom.Write("STATUS" & vbCr)
                 While Wait < 20
                     While SerialPortCom.BytesToRead > 0
-                        t += SerialPortCom.ReadExisting()
+                        Odpowiedz += SerialPortCom.ReadExisting()
                     End While
-                    If t.IndexOf("OK-STATUS") >= 0 Then
+                    If Odpowiedz.IndexOf("OK-STATUS") >= 0 Then
                         Dobrze = True
                         Exit While
                     End If
@@ -888,11 +888,11 @@ Public Class FormKonfig
                 End While
 
                 If Dobrze Then
-                    MessageBox.Show(t, "Test", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                    MessageBox.Show(Odpowiedz, "Test", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Else
                     ' No bytes at all means no link. Bytes without the expected reply mean some
                     ' other device answered.
-                    If t = "" Then
+                    If Odpowiedz = "" Then
                         MessageBox.Show("Brak komunikacji z kolektorem", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                     Else
                         MessageBox.Show("Nie rozpoznane urządzenie", "Błąd", MessageBoxButtons.OK, MessageBoxIcon.Warning)
